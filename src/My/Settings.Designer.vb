@@ -43,6 +43,15 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("/dev/usb/lp0")>  _
+        Public ReadOnly Property UsbPort() As String
+            Get
+                Return CType(Me("UsbPort"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 
