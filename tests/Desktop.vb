@@ -1,5 +1,3 @@
-Imports System.Runtime.CompilerServices
-
 ' The forms share one message loop and the probe's environment, so the tests run one at a time.
 <Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
 
