@@ -31,11 +31,13 @@ Public Class VB_CPCL
                 Result = printer.AddLine(10, 900, 80, 970, 3)
                 Result = printer.SetDensity(3)
                 Result = printer.Print()
+                If 0 <> Result Then MessageBox.Show("Print failed.")
 
                 ' Teardown runs in reverse order of setup: port first, then the printer object.
                 Result = printer.DemoPortClose()
                 Result = printer.DemoPrinterDestroy()
             Else
+                Result = printer.DemoPrinterDestroy()
                 MessageBox.Show("Usb Device not found.")
                 Close()
             End If

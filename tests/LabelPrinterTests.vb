@@ -59,6 +59,17 @@ Public Class LabelPrinterTests
     End Sub
 
     <Fact>
+    Public Sub FailedPrintStillTearsDownWithoutAnError()
+        ' Every write to /dev/full fails, as to a printer that stops taking data.
+        My.MySettings.Default("UsbPort") = "/dev/full"
+        Using window As New VB_CPCL()
+            window.Show()
+            Answer("OK")
+            window.Button1.PerformClick()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub RotationBarCodeTypeAndBarCodeTextOff()
         Dim printer As New DemoPrinter()
         printer.DemoPrinterCreator("HM-A300")

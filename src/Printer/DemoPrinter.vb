@@ -43,8 +43,13 @@ Namespace Printer
             Return 0
         End Function
 
+        'Closing flushes what a failed Print left unsent; the port is released even when that fails.
         Public Function DemoPortClose() As Integer
-            Port.Close()
+            Try
+                Port.Close()
+            Catch ex As IOException
+                Return -1
+            End Try
             Return 0
         End Function
 
