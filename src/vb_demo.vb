@@ -32,10 +32,10 @@ Public Class vb_demo
         rc = HVP_OpenProbe(0)  'Open probe at index 0
 
         If rc < 0 Then
-            ' -8 means invalid calibration and serial number. It only triggers a warning, and the
-            ' probe is still queried and metered. Every other negative code exits through
-            ' FatalError, so the MsgBox is reached only for -8.
-            If rc <> -8 Then FatalError(rc)
+            ' HVP_ERR_CHECKSUM means invalid calibration and serial number. It only triggers a
+            ' warning, and the probe is still queried and metered. Every other negative code exits
+            ' through FatalError, so the MsgBox is reached only for HVP_ERR_CHECKSUM.
+            If rc <> HVP_ERR_CHECKSUM Then FatalError(rc)
             MsgBox("HV probe is not calibrated", MsgBoxStyle.OkOnly, "Warning")
         End If
 
@@ -94,25 +94,25 @@ Public Class vb_demo
 
         'Convert error code to text.
         Select Case errcode
-            Case -1
+            Case HVP_ERR_DEVICE_MALLOC
                 errorstring = "Insufficient memory"
-            Case -2
+            Case HVP_ERR_DEVICE_OPEN
                 errorstring = "Can't read device info"
-            Case -3
+            Case HVP_ERR_READ_OPEN
                 errorstring = "Can't open device for reading"
-            Case -4
+            Case HVP_ERR_WRITE_OPEN
                 errorstring = "Can't open device for writing"
-            Case -5
+            Case HVP_ERR_READ
                 errorstring = "Can't read device"
-            Case -6
+            Case HVP_ERR_WRITE
                 errorstring = "Can't write device"
-            Case -7
+            Case HVP_ERR_PROBE_ID
                 errorstring = "Invalid probe number"
-            Case -8
+            Case HVP_ERR_CHECKSUM
                 errorstring = "Invalid calibration and serial number"
-            Case -9
+            Case HVP_ERR_PROBE_CLOSED
                 errorstring = "Probe is not open"
-            Case -10
+            Case HVP_ERR_DEVICE_PARAM
                 errorstring = "Unexpected device parameter"
             Case Else
                 errorstring = errcode.ToString
