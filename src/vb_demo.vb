@@ -1,4 +1,4 @@
-Imports HVProbe
+Imports VB_Demo.HVProbe
 Imports System.IO
 Imports System.Text
 
