@@ -45,7 +45,7 @@ Public Class vb_demo
 
         lblProbeInfo.Text = "Model " & probe_info.model.ToString &
             vbCrLf & "Serial number " & probe_info.serialnum.ToString &
-            vbCrLf & "Firmware " & probe_info.firmware_info.ToString
+            vbCrLf & "Firmware " & probe_info.firmware_info
 
         'User interface adjustments
         grpDataLogging.Enabled = True
